@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="PatientFeedBackEntry.aspx.vb"
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="PatientFeedBackEntry.aspx.vb"
     Inherits="PF_PatientFeedBackEntry" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
@@ -10,6 +10,10 @@
     <link href="../css/LaundryStyle.css" rel="stylesheet" type="text/css" />
     <link href="../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css" rel="stylesheet" />
     <link href="../css/NSStyle.css" rel="stylesheet" type="text/css" />
+    <script src="../node_modules/jquery/jquery.min.js" type="text/javascript"></script>
+    <script src="../jqueryui/js/jquery-ui.js" type="text/javascript"></script>
+    <script src="../node_modules/datatables/media/js/jquery.dataTables.min.js" type="text/javascript"></script>
+    <script src="PatientFeedBackEntry.js" type="text/javascript"></script>
     <style type="text/css">
         .required {
             color: #f00;
@@ -109,7 +113,7 @@
         <asp:UpdatePanel ID="UpdatePanel1" runat="server">
             <ContentTemplate>
                 <table id="tblIp" runat="server" class="TableStyle"
-                    style="width: 100%; height: 10%; background-color: #D2D2D2; margin-bottom: 0px; background-color: rgb(240, 240, 240); box-sizing: border-box;">
+                    style="width: 100%; height: 10%; margin-bottom: 0px; background-color: rgb(240, 240, 240); box-sizing: border-box;">
                     <tr>
                         <td style="width: 8%">IP#
                         </td>
