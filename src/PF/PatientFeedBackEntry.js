@@ -1,5 +1,5 @@
 // Scripts that the feedback entry page's server code calls: messages, the questions grid, Print and Close.
-function ShowDialog(title, message) {
+function ShowError(title, message) {
     $(function () {
         $('<div></div>').text(message).dialog({
             title: title, modal: true,
@@ -8,12 +8,8 @@ function ShowDialog(title, message) {
     });
 }
 
-function ShowError(title, message) {
-    ShowDialog(title, message);
-}
-
 function ShowSuccess() {
-    ShowDialog('Success', 'Patient Feedback saved successfully.');
+    ShowError('Success', 'Patient Feedback saved successfully.');
 }
 
 function SetDatatable() {

@@ -26,10 +26,14 @@ Namespace Cylaza.Mediware.CAS.Core
             Return dt
         End Function
 
-        Public Function GetFeedBackCount(condition As String) As String
-            Using con = OpenConnection(), cmd As New NpgsqlCommand("SELECT COUNT(*) FROM PF_FEEDBACK " & condition, con)
-                Return cmd.ExecuteScalar().ToString()
+        Private Shared Function GetScalar(sql As String) As Object
+            Using con = OpenConnection(), cmd As New NpgsqlCommand(sql, con)
+                Return cmd.ExecuteScalar()
             End Using
+        End Function
+
+        Public Function GetFeedBackCount(condition As String) As String
+            Return GetScalar("SELECT COUNT(*) FROM PF_FEEDBACK " & condition).ToString()
         End Function
 
         Public Function GetRanks(condition As String) As DataTable
@@ -37,9 +41,7 @@ Namespace Cylaza.Mediware.CAS.Core
         End Function
 
         Public Function GetRanksCnt() As Integer
-            Using con = OpenConnection(), cmd As New NpgsqlCommand("SELECT COUNT(*) FROM PF_RANK WHERE PFC_STATUS = 'Y' AND PFN_VALUE > 0", con)
-                Return CInt(cmd.ExecuteScalar())
-            End Using
+            Return CInt(GetScalar("SELECT COUNT(*) FROM PF_RANK WHERE PFC_STATUS = 'Y' AND PFN_VALUE > 0"))
         End Function
 
         Public Function GetInPatientListFrontDesk(visitDate As Date, condition As String) As DataTable
