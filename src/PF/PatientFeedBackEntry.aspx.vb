@@ -410,7 +410,7 @@ Partial Public Class PF_PatientFeedBackEntry
     Protected Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
         Dim _generic As New GenFunction
         Try
-            DirectCast(_pfDto, DTO).UserCode = Session("UserCode")
+            _pfDto.UserCode = Session("UserCode")
             _pfDto.EntryUser = Session("UserCode")
             _pfDto.HoCode = Session("HoCode").ToString
             If Save() Then
@@ -440,7 +440,7 @@ Partial Public Class PF_PatientFeedBackEntry
     Protected Sub btnSaveAndPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSaveAndPrint.Click
         Dim _generic As New GenFunction
         Try
-            DirectCast(_pfDto, DTO).UserCode = Session("UserCode")
+            _pfDto.UserCode = Session("UserCode")
             _pfDto.EntryUser = Session("UserCode")
             _pfDto.HoCode = Session("HoCode").ToString
             If Save() Then
