@@ -229,12 +229,12 @@ Partial Public Class PF_PatientFeedBackEntry
             Dim row2 As Short = 0
             Dim _patientType, PtNo As String
             Dim dt0 As DataTable
-            Dim visibleRank As Integer = 4
-            Dim colDefault As Integer = 5
-            Dim col1 As Integer = 6
-            Dim col2 As Integer = 7
-            Dim col3 As Integer = 8
-            Dim col4 As Integer = 9
+            Dim colRank5 As Integer = 4
+            Dim colRank4 As Integer = 5
+            Dim colRank3 As Integer = 6
+            Dim colRank2 As Integer = 7
+            Dim colRank1 As Integer = 8
+            Dim colRank0 As Integer = 9
             If hdnIpNo.Value <> "" Then
                 _patientType = "I"
                 PtNo = hdnIpNo.Value
@@ -285,33 +285,33 @@ Partial Public Class PF_PatientFeedBackEntry
 
                     If row("PFN_VALUE").ToString = "0" Then
 
-                        Me.grdOptions.Columns(col4).Visible = True
+                        Me.grdOptions.Columns(colRank0).Visible = True
                     End If
                     If row("PFN_VALUE").ToString = "1" Then
 
-                        Me.grdOptions.Columns(col3).Visible = True
+                        Me.grdOptions.Columns(colRank1).Visible = True
 
                     End If
 
                     If row("PFN_VALUE").ToString = "2" Then
 
-                        Me.grdOptions.Columns(col2).Visible = True
+                        Me.grdOptions.Columns(colRank2).Visible = True
 
                     End If
 
                     If row("PFN_VALUE").ToString = "3" Then
 
-                        Me.grdOptions.Columns(col1).Visible = True
+                        Me.grdOptions.Columns(colRank3).Visible = True
 
                     End If
                     If row("PFN_VALUE").ToString = "4" Then
 
-                        Me.grdOptions.Columns(colDefault).Visible = True
+                        Me.grdOptions.Columns(colRank4).Visible = True
 
                     End If
                     If row("PFN_VALUE").ToString = "5" Then
 
-                        Me.grdOptions.Columns(visibleRank).Visible = True
+                        Me.grdOptions.Columns(colRank5).Visible = True
 
                     End If
 
