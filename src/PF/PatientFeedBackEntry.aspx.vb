@@ -59,9 +59,7 @@ Partial Public Class PF_PatientFeedBackEntry
     End Sub
     Public Function loadrank() As Boolean
         Try
-            Dim _pfrBll2 As New PFeedBackRankDto
-            Dim ch As String = ""
-            ch = "<span class='RankCss'>Rank </span>"
+            Dim ch As String = "<span class='RankCss'>Rank </span>"
             Dim i As Integer = 0
 
             _dt = _pfBll.GetRanks("")
@@ -274,8 +272,6 @@ Partial Public Class PF_PatientFeedBackEntry
 
                 grdOptions.DataSource = _dt
                 grdOptions.DataBind()
-
-                dt0 = New DataTable
 
                 dt0 = _pfBll.GetRanks("")
 
