@@ -59,16 +59,16 @@ Partial Public Class PF_PatientFeedBackEntry
     End Sub
     Public Function loadrank() As Boolean
         Try
-            Dim ch As String = "<span class='RankCss'>Rank </span>"
+            Dim rankLegend As String = "<span class='RankCss'>Rank </span>"
             Dim i As Integer = 0
 
             _dt = _pfBll.GetRanks("")
             If _dt.Rows.Count > 0 And Not IsNothing(_dt) Then
                 For i = 0 To _dt.Rows.Count - 1
-                    If ch = "<span class='RankCss'>Rank </span>" Then
-                        ch = ch + StrConv(_dt.Rows(i)(1).ToString, VbStrConv.ProperCase) + "<span class='RankValue'>" + _dt.Rows(i)(3).ToString + "</span> "
+                    If rankLegend = "<span class='RankCss'>Rank </span>" Then
+                        rankLegend = rankLegend + StrConv(_dt.Rows(i)(1).ToString, VbStrConv.ProperCase) + "<span class='RankValue'>" + _dt.Rows(i)(3).ToString + "</span> "
                     Else
-                        ch = ch + " " + StrConv(_dt.Rows(i)(1).ToString, VbStrConv.ProperCase) + "<span class='RankValue'>" + _dt.Rows(i)(3).ToString + "</span> "
+                        rankLegend = rankLegend + " " + StrConv(_dt.Rows(i)(1).ToString, VbStrConv.ProperCase) + "<span class='RankValue'>" + _dt.Rows(i)(3).ToString + "</span> "
                     End If
                 Next
 
@@ -96,7 +96,7 @@ Partial Public Class PF_PatientFeedBackEntry
 
                 Next
 
-                DivRank.InnerHtml = ch
+                DivRank.InnerHtml = rankLegend
                 Return True
             Else
                 RunScript("ShowError('Error','Please set Ranks.')")
